@@ -79,7 +79,7 @@ Public Class Form1
                                 sNameOfOS = "Windows 95"
                                 Return True
                             Case 10
-                                If .Version.Revision.ToString = "2222A" Then
+                                If .Version.Build = 2222 Then
                                     sNameOfOS = "Windows 98 Second Edition"
                                     Return True
                                 Else
