@@ -48,13 +48,13 @@ Public Class Form1
     ''' The check is a text prefix on the runtime version, so a version such as "2.0.50727.42"
     ''' passes. The caller then prints the whole string.
     ''' </summary>
-    Private Function IsFramework20Running(ByRef sFrameworkSN As String) As Boolean
+    Private Function IsFramework20Running(ByRef sFrameworkVersion As String) As Boolean
         ' Cleared before the lookup so the caller never sees a value left over from an earlier
         ' call.
-        sFrameworkSN = ""
+        sFrameworkVersion = ""
         Try
-            sFrameworkSN = System.Environment.Version.ToString
-            IsFramework20Running = sFrameworkSN.StartsWith("2.0")
+            sFrameworkVersion = System.Environment.Version.ToString
+            IsFramework20Running = sFrameworkVersion.StartsWith("2.0")
         Catch e As Exception
             IsFramework20Running = True
         End Try
