@@ -64,14 +64,10 @@ Public Class Form1
     ''' Win32Windows minors other than 0, 10 and 90, fall through to False with an empty name.
     ''' </summary>
     Private Function IsFoundOS(ByRef sNameOfOS As String) As Boolean
-        Dim ov As System.OperatingSystem
-
         sNameOfOS = ""
 
         Try
-            ov = Environment.OSVersion
-
-            With ov
+            With Environment.OSVersion
                 Select Case .Platform
                     Case PlatformID.Win32Windows
                         Select Case .Version.Minor
